@@ -8,6 +8,8 @@ Public Class frmAuthorizace
         InitializeComponent()
 
         'Add any initialization after the InitializeComponent() call
+        'Mono's TextBox has a built-in menu that would stand before ContextMenuStrip1
+        Me.tbAutbonusRc.ContextMenu = Nothing
 
     End Sub
 
