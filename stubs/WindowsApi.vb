@@ -4,8 +4,6 @@
 ' Microsoft.Win32.Registry (under Mono a file-backed registry in the folder that
 ' MONO_REGISTRY_PATH names), messages to Win32Exception, the connection state to
 ' System.Net.NetworkInformation.
-Imports Microsoft.Win32
-
 Module WindowsApi
     Public Const HKEY_LOCAL_MACHINE As Int32 = &H80000002
     Public Const FORMAT_MESSAGE_ALLOCATE_BUFFER As Int32 = &H100

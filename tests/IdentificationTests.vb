@@ -1,13 +1,5 @@
 Public Class IdentificationTests
-    Implements IDisposable
-
-    Public Sub New()
-        Install()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        CloseDialog()
-    End Sub
+    Inherits InstalledDialogTest
 
     <Fact>
     Public Sub ShowsTheInstallationDataAndEnablesTheCodeField()

@@ -32,10 +32,6 @@ Module Installation
         Return dialog
     End Function
 
-    Public Sub CloseDialog()
-        Autorizace_new.My.MyProject.Forms.frmAuthorizace = Nothing
-    End Sub
-
     ' Hands the next window that opens over the dialog to action.
     Public Sub OnNextWindow(ByVal action As Action(Of Form))
         Dim timer As New Timer With {.Interval = 100}
@@ -61,3 +57,16 @@ Module Installation
         Return message
     End Function
 End Module
+
+' Each test starts from a new installation and ends with the dialog closed.
+Public MustInherit Class InstalledDialogTest
+    Implements IDisposable
+
+    Protected Sub New()
+        Install()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Autorizace_new.My.MyProject.Forms.frmAuthorizace = Nothing
+    End Sub
+End Class

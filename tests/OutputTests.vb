@@ -1,13 +1,5 @@
 Public Class OutputTests
-    Implements IDisposable
-
-    Public Sub New()
-        Install()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        CloseDialog()
-    End Sub
+    Inherits InstalledDialogTest
 
     <Fact>
     Public Sub PrintsALongTextOverSeveralPagesToItsEnd()
