@@ -31,8 +31,9 @@ Public Class OutputTests
     Public Sub EmailHandsTheIdentificationToTheMailClient()
         Dim folder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName
         Dim handed = IO.Path.Combine(folder, "address")
-        IO.File.WriteAllText(IO.Path.Combine(folder, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" > """ & handed & """" & vbLf)
-        Process.Start("chmod", "+x """ & IO.Path.Combine(folder, "xdg-open") & """").WaitForExit()
+        Dim mailClient = IO.Path.Combine(folder, "xdg-open")
+        IO.File.WriteAllText(mailClient, "#!/bin/sh" & vbLf & "echo ""$1"" > """ & handed & """" & vbLf)
+        Process.Start("chmod", "+x """ & mailClient & """").WaitForExit()
         Environment.SetEnvironmentVariable("PATH", folder & ":" & Environment.GetEnvironmentVariable("PATH"))
         OpenDialog().cmdEmail.PerformClick()
         Threading.SpinWait.SpinUntil(Function() IO.File.Exists(handed) AndAlso IO.File.ReadAllText(handed).EndsWith(vbLf), 10000)
