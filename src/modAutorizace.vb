@@ -1,4 +1,4 @@
-Module Module_Renamed
+Module modAutorizace
     Public sLicence As String
     Public sIdent As String
     Private sInstTimeK As String
