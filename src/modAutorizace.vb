@@ -13,8 +13,8 @@ Module modAutorizace
 
     Public Sub GetIdentifikation()
         Dim iKey, iKeyK As Int32
-        Dim iRetVal, ies, iew, iec, viol, iiv As Int32
-        Dim iewerror, iualerror, iedacces, iedferr2 As Int32
+        Dim iRetVal, iErrKey, iErrIdent, iLen, iLenUser, iLenIdent As Int32
+        Dim iErrKeyK, iErrInstTime, iErrUser, iErrComp As Int32
         Dim varvalue As String
         Dim sKey As String
         flbonusRc = 0
@@ -25,49 +25,49 @@ Module modAutorizace
         On Error GoTo ende
         'Nastaveni pri instalaci
         sKey = "SOFTWARE\Microsoft\Shared Tools\Slide.ocx"
-        iewerror = RegOpenKeyEx(HKEY_LOCAL_MACHINE, sKey, 0, 131097, iKeyK)
-        If iewerror = 0 Then
+        iErrKeyK = RegOpenKeyEx(HKEY_LOCAL_MACHINE, sKey, 0, 131097, iKeyK)
+        If iErrKeyK = 0 Then
             'Nastaveni Autorizace
             sKey = "SOFTWARE\TorteRia\Bricscad_v10\TorteRia"
-            ies = RegOpenKeyEx(HKEY_LOCAL_MACHINE, sKey, 0, 131097, iKey)
-            If ies = 0 Then
+            iErrKey = RegOpenKeyEx(HKEY_LOCAL_MACHINE, sKey, 0, 131097, iKey)
+            If iErrKey = 0 Then
                 'Cteni Licence
-                ies = RegQueryValueEx(iKey, "Licence", 0, 1, 0, iec)
-                varvalue = StrDup(iec, Chr(0))
-                ies = RegQueryValueEx(iKey, "Licence", 0, 1, varvalue, iec)
-                sLicence = Left(varvalue, iec - 1)
+                iErrKey = RegQueryValueEx(iKey, "Licence", 0, 1, 0, iLen)
+                varvalue = StrDup(iLen, Chr(0))
+                iErrKey = RegQueryValueEx(iKey, "Licence", 0, 1, varvalue, iLen)
+                sLicence = Left(varvalue, iLen - 1)
                 'Cteni identifikace
-                iualerror = RegQueryValueEx(iKeyK, "03", 0, 1, 0, iec)
-                If iualerror = 0 Then
-                    varvalue = StrDup(iec, Chr(0))
-                    iualerror = RegQueryValueEx(iKeyK, "03", 0, 1, varvalue, iec)
-                    sInstTimeK = Left(varvalue, iec - 1)
-                    iew = RegQueryValueEx(iKey, "Komplet", 0, 1, 0, iiv)
-                    If iew = 0 Or iew = 234 Then
-                        varvalue = StrDup(iiv, Chr(0))
-                        iew = RegQueryValueEx(iKey, "Komplet", 0, 1, varvalue, iiv)
-                        sIdent = Left(varvalue, iiv - 1)
+                iErrInstTime = RegQueryValueEx(iKeyK, "03", 0, 1, 0, iLen)
+                If iErrInstTime = 0 Then
+                    varvalue = StrDup(iLen, Chr(0))
+                    iErrInstTime = RegQueryValueEx(iKeyK, "03", 0, 1, varvalue, iLen)
+                    sInstTimeK = Left(varvalue, iLen - 1)
+                    iErrIdent = RegQueryValueEx(iKey, "Komplet", 0, 1, 0, iLenIdent)
+                    If iErrIdent = 0 Or iErrIdent = 234 Then
+                        varvalue = StrDup(iLenIdent, Chr(0))
+                        iErrIdent = RegQueryValueEx(iKey, "Komplet", 0, 1, varvalue, iLenIdent)
+                        sIdent = Left(varvalue, iLenIdent - 1)
                         With frmAuthorizace
                             .lblTAutbonusRc.Enabled = True
                             .tbAutbonusRc.Enabled = True
                         End With
                         flbonusRc = 1
                     Else
-                        Call ErrMess(iew)
+                        Call ErrMess(iErrIdent)
                     End If
                 End If
                 'Cteni User a Company
-                iedacces = RegQueryValueEx(iKey, "UserName", 0, 1, 0, viol)
-                If iedacces = 0 Or iedacces = 234 Then
-                    varvalue = StrDup(viol, Chr(0))
-                    iedacces = RegQueryValueEx(iKey, "UserName", 0, 1, varvalue, viol)
-                    sUser = Left(varvalue, viol - 1)
+                iErrUser = RegQueryValueEx(iKey, "UserName", 0, 1, 0, iLenUser)
+                If iErrUser = 0 Or iErrUser = 234 Then
+                    varvalue = StrDup(iLenUser, Chr(0))
+                    iErrUser = RegQueryValueEx(iKey, "UserName", 0, 1, varvalue, iLenUser)
+                    sUser = Left(varvalue, iLenUser - 1)
                 End If
-                iedferr2 = RegQueryValueEx(iKey, "Company", 0, 1, 0, iec)
-                If iedferr2 = 0 Or iedferr2 = 234 Then
-                    varvalue = StrDup(iec, Chr(0))
-                    iedferr2 = RegQueryValueEx(iKey, "Company", 0, 1, varvalue, iec)
-                    sComp = Left(varvalue, iec - 1)
+                iErrComp = RegQueryValueEx(iKey, "Company", 0, 1, 0, iLen)
+                If iErrComp = 0 Or iErrComp = 234 Then
+                    varvalue = StrDup(iLen, Chr(0))
+                    iErrComp = RegQueryValueEx(iKey, "Company", 0, 1, varvalue, iLen)
+                    sComp = Left(varvalue, iLen - 1)
                 End If
                 iRetVal = RegCloseKey(iKey)
                 iRetVal = RegCloseKey(iKeyK)
