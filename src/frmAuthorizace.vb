@@ -58,7 +58,7 @@ Public Class frmAuthorizace
 
     Private Sub frmAuthorizace_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim strDescription As String
-        Dim intstrDescription As Long
+        Dim lngFlags As Long
 
         With Me
             .cmdOk.Enabled = False
@@ -69,7 +69,7 @@ Public Class frmAuthorizace
         'Cteni Identifikace
         GetIdentifikation()
 
-        If InternetGetConnectedStateEx(intstrDescription, strDescription, 512, 0) <> 0 Then
+        If InternetGetConnectedStateEx(lngFlags, strDescription, 512, 0) <> 0 Then
             Me.cmdEmail.Enabled = True
         End If
 
