@@ -43,7 +43,7 @@ Module modAutorizace
                     iErrInstTime = RegQueryValueEx(iKeyK, "03", 0, 1, varvalue, iLen)
                     sInstTimeK = Left(varvalue, iLen - 1)
                     iErrIdent = RegQueryValueEx(iKey, "Komplet", 0, 1, 0, iLenIdent)
-                    If iErrIdent = 0 Or iErrIdent = 234 Then
+                    If iErrIdent = 0 Or iErrIdent = ERROR_MORE_DATA Then
                         varvalue = StrDup(iLenIdent, Chr(0))
                         iErrIdent = RegQueryValueEx(iKey, "Komplet", 0, 1, varvalue, iLenIdent)
                         sIdent = Left(varvalue, iLenIdent - 1)
@@ -58,13 +58,13 @@ Module modAutorizace
                 End If
                 'Cteni User a Company
                 iErrUser = RegQueryValueEx(iKey, "UserName", 0, 1, 0, iLenUser)
-                If iErrUser = 0 Or iErrUser = 234 Then
+                If iErrUser = 0 Or iErrUser = ERROR_MORE_DATA Then
                     varvalue = StrDup(iLenUser, Chr(0))
                     iErrUser = RegQueryValueEx(iKey, "UserName", 0, 1, varvalue, iLenUser)
                     sUser = Left(varvalue, iLenUser - 1)
                 End If
                 iErrComp = RegQueryValueEx(iKey, "Company", 0, 1, 0, iLen)
-                If iErrComp = 0 Or iErrComp = 234 Then
+                If iErrComp = 0 Or iErrComp = ERROR_MORE_DATA Then
                     varvalue = StrDup(iLen, Chr(0))
                     iErrComp = RegQueryValueEx(iKey, "Company", 0, 1, varvalue, iLen)
                     sComp = Left(varvalue, iLen - 1)

@@ -12,7 +12,7 @@ Module WindowsApi
 
     Private Const ERROR_FILE_NOT_FOUND As Int32 = 2
     Private Const ERROR_INVALID_HANDLE As Int32 = 6
-    Private Const ERROR_MORE_DATA As Int32 = 234
+    Public Const ERROR_MORE_DATA As Int32 = 234
     Private Const KEY_WRITE As Int32 = 131078
 
     Private ReadOnly openKeys As New Dictionary(Of Int32, RegistryKey)
