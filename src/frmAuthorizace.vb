@@ -32,10 +32,8 @@ Public Class frmAuthorizace
 
     Private Sub cmdFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFile.Click
         Dim theSaveDialog As New SaveFileDialog
-        Dim RoutDoc As String
 
         With theSaveDialog
-            .CreatePrompt = True
             .Filter = "Ritchtext file (*.rtf)|*.rtf"
             .FileName = "Autorizace TorteRia 5.10"
             .AutoUpgradeEnabled = False
@@ -44,8 +42,7 @@ Public Class frmAuthorizace
             If .ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         End With
 
-        RoutDoc = theSaveDialog.FileName
-        Me.RichTextBoxPrintCtrl1.SaveFile(RoutDoc)
+        Me.RichTextBoxPrintCtrl1.SaveFile(theSaveDialog.FileName)
 
     End Sub
 
